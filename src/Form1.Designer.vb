@@ -210,6 +210,7 @@ Partial Class Form1
         '
         Me.sbcmb.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold)
         Me.sbcmb.Items.Add("1")
+        Me.sbcmb.Items.Add("2")
         Me.sbcmb.Location = New System.Drawing.Point(88, 53)
         Me.sbcmb.Name = "sbcmb"
         Me.sbcmb.Size = New System.Drawing.Size(66, 26)
@@ -219,6 +220,8 @@ Partial Class Form1
         '
         Me.ptycmb.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold)
         Me.ptycmb.Items.Add("None")
+        Me.ptycmb.Items.Add("Even")
+        Me.ptycmb.Items.Add("Odd")
         Me.ptycmb.Location = New System.Drawing.Point(522, 16)
         Me.ptycmb.Name = "ptycmb"
         Me.ptycmb.Size = New System.Drawing.Size(91, 26)
