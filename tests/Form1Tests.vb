@@ -47,8 +47,9 @@ Public Class Form1Tests
         Return CType(Member(list), List(Of PictureBox)).Select(Function(tile) tile.BackColor).ToArray()
     End Function
 
-    Private Function TitleSays(text As String) As Boolean
-        Return form.Text.EndsWith(" " & text) AndAlso DateTime.TryParse(form.Text.Substring(0, form.Text.Length - text.Length - 1), Nothing)
+    ' True when the line is a time, a space and the text, as Form1 writes its title and time-outs.
+    Private Shared Function Stamped(line As String, text As String) As Boolean
+        Return line.EndsWith(" " & text) AndAlso DateTime.TryParse(line.Substring(0, line.Length - text.Length - 1), Nothing)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -78,7 +79,7 @@ Public Class Form1Tests
         Find(Of Button)("openbtn").PerformClick()
 
         Dim port As Ports.SerialPort = CType(Member("serialPort"), Ports.SerialPort)
-        Assert.True(TitleSays("=>Open COM0 sucessfully!"), form.Text)
+        Assert.True(Stamped(form.Text, "=>Open COM0 sucessfully!"), form.Text)
         Assert.True(port.IsOpen)
         Assert.Equal({Ports.Parity.Even, 115200, 8, Ports.StopBits.Two, 300}, New Object() {port.Parity, port.BaudRate, port.DataBits, port.StopBits, port.ReadTimeout})
         Assert.False(Find(Of Button)("openbtn").Enabled)
@@ -114,7 +115,7 @@ Public Class Form1Tests
 
         Assert.False(CType(Member("_timer1"), Timer).Enabled)
         Assert.False(CType(Member("serialPort"), Ports.SerialPort).IsOpen)
-        Assert.True(TitleSays("=>Disconnect COM0"), form.Text)
+        Assert.True(Stamped(form.Text, "=>Disconnect COM0"), form.Text)
         Assert.True(Find(Of Button)("openbtn").Enabled)
         Assert.False(Find(Of Button)("closebtn").Enabled)
     End Sub
@@ -136,7 +137,7 @@ Public Class Form1Tests
 
         Dim printed As String = console.ToString().TrimEnd()
         If inputs Is Nothing Then
-            Assert.True(DateTime.TryParse(printed.Substring(0, printed.Length - expected.Length), Nothing), printed)
+            Assert.True(Stamped(printed, expected), printed)
         End If
         Assert.EndsWith(expected, printed)
     End Sub

@@ -61,7 +61,8 @@ Namespace Modbus.Device
             port.Write(frame.ToArray(), 0, frame.Count)
 
             Dim reply As New List(Of Byte)(Receive(3))
-            If (reply(1) And &H80) <> 0 Then
+            Dim isException As Boolean = (reply(1) And &H80) <> 0
+            If isException Then
                 reply.AddRange(Receive(2))
             ElseIf functionCode = 5 Then
                 reply.AddRange(Receive(5))
@@ -73,7 +74,7 @@ Namespace Modbus.Device
             If crc(0) <> reply(reply.Count - 2) OrElse crc(1) <> reply(reply.Count - 1) Then
                 Throw New IO.IOException("Checksum of the reply failed.")
             End If
-            If (reply(1) And &H80) <> 0 Then
+            If isException Then
                 Throw New SlaveException(reply(1), reply(2))
             End If
             Return reply.ToArray()
