@@ -85,7 +85,7 @@ Public Partial Class Form1
             serialPort.Open()
             master = ModbusSerialMaster.CreateRtu(serialPort)
             ' A device that does not answer within 300 ms raises an exception, which timer1_Tick
-            ' catches.
+            ' and DO_click catch.
             master.Transport.ReadTimeout = 300
 
             Text = System.DateTime.Now.ToString() & " =>Open " & serialPort.PortName & " sucessfully!"
@@ -201,11 +201,15 @@ Public Partial Class Form1
             ' click writes on, and any other color writes off. The tile changes only on the next
             ' timer tick. If the off colors in timer1_Tick or Form1_Load change, this test must
             ' change with them.
-            If CType(sender, PictureBox).BackColor = Color.DarkRed Then
-                master.WriteSingleCoil(slaveAddress, writeAddress, True)
-            Else
-                master.WriteSingleCoil(slaveAddress, writeAddress, False)
-            End If
+            Try
+                If CType(sender, PictureBox).BackColor = Color.DarkRed Then
+                    master.WriteSingleCoil(slaveAddress, writeAddress, True)
+                Else
+                    master.WriteSingleCoil(slaveAddress, writeAddress, False)
+                End If
+            Catch ex As Exception
+                Console.WriteLine(System.DateTime.Now.ToString() & " " & ex.Message)
+            End Try
         End If
     End Sub
 

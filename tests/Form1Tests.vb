@@ -121,16 +121,17 @@ Public Class Form1Tests
     End Sub
 
     <Theory>
-    <InlineData("1011", "Function Code: 82" & vbLf & "Exception Code: 2----> Illegal data address!")>
-    <InlineData(Nothing, "The operation has timed out.")>
-    Public Sub PollErrorsGoToTheConsole(inputs As String, expected As String)
+    <InlineData("timer1_Tick", "1011", "Function Code: 82" & vbLf & "Exception Code: 2----> Illegal data address!")>
+    <InlineData("timer1_Tick", Nothing, "The operation has timed out.")>
+    <InlineData("DO_click", Nothing, "The operation has timed out.")>
+    Public Sub PollAndClickErrorsGoToTheConsole(handler As String, inputs As String, expected As String)
         StartDevice(inputs)
         Find(Of Button)("openbtn").PerformClick()
         Dim console As New StringWriter With {.NewLine = vbLf}
         Dim standardOutput As TextWriter = System.Console.Out
         System.Console.SetOut(console)
         Try
-            Handle("timer1_Tick")
+            Handle(handler, CType(Member("listDO"), List(Of PictureBox))(0))
         Finally
             System.Console.SetOut(standardOutput)
         End Try
