@@ -118,14 +118,14 @@ Public Partial Class Form1
             Dim i As Integer
             Dim slaveAddress As Byte = 1
             Dim startReadAddress As UShort = 0
-            Dim readLenght As UShort = 8
+            Dim readLength As UShort = 8
 
             Dim ret_di As Boolean()
 
-            ret_di = master.ReadInputs(slaveAddress, startReadAddress, readLenght)
+            ret_di = master.ReadInputs(slaveAddress, startReadAddress, readLength)
 
-            ' listDI and listDO hold eight tiles each, so readLenght must not exceed 8.
-            For i = 0 To readLenght - 1
+            ' listDI and listDO hold eight tiles each, so readLength must not exceed 8.
+            For i = 0 To readLength - 1
                 If ret_di(i) Then
                     listDI(i).BackColor = Color.DodgerBlue
                 Else
@@ -136,9 +136,9 @@ Public Partial Class Form1
 
             Dim ret_do As Boolean()
 
-            ret_do = master.ReadCoils(slaveAddress, startReadAddress, readLenght)
+            ret_do = master.ReadCoils(slaveAddress, startReadAddress, readLength)
 
-            For i = 0 To readLenght - 1
+            For i = 0 To readLength - 1
                 If ret_do(i) Then
                     listDO(i).BackColor = Color.Red
                 Else
