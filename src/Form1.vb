@@ -148,17 +148,17 @@ Public Partial Class Form1
 
 
         Catch ex As Exception
-            Dim [GetType] As String = ex.GetType.ToString
+            Dim exceptionNamespace As String = ex.GetType.ToString
             Dim Message As String = ex.Message
 
             ' Keeps only the first namespace segment of the type name, e.g.
             ' "System.TimeoutException" becomes "System".
-            [GetType] = [GetType].Remove([GetType].IndexOf("."), [GetType].Length - [GetType].IndexOf("."))
+            exceptionNamespace = exceptionNamespace.Remove(exceptionNamespace.IndexOf("."), exceptionNamespace.Length - exceptionNamespace.IndexOf("."))
 
-            If [GetType] = "System" Then
+            If exceptionNamespace = "System" Then
                 Console.WriteLine(System.DateTime.Now.ToString() & " " & ex.Message)
 
-            ElseIf [GetType] = "Modbus" Then
+            ElseIf exceptionNamespace = "Modbus" Then
                 ' Assumes each line after the first begins with a fixed 17-character label. The
                 ' parsing below depends on that message layout.
                 Message = Message.Remove(0, Message.IndexOf(vbNewLine) + 17)
